@@ -27,7 +27,8 @@ Public Class PrincipalContext
         If String.IsNullOrEmpty(server) Then
             Throw New InvalidOperationException("ADTEST_LDAP_SERVER (host:port) is not set.")
         End If
-        connection.Connect(server.Split(":"c)(0), CInt(server.Split(":"c)(1)))
+        Dim hostPort As String() = server.Split(":"c)
+        connection.Connect(hostPort(0), CInt(hostPort(1)))
         connection.Bind(Nothing, Nothing)
         baseDN = connection.Read("", {"namingContexts"}).getAttribute("namingContexts").StringValue
     End Sub
