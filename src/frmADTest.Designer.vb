@@ -64,7 +64,7 @@ Partial Class frmADTest
         Me.ListarUsuariosButton.Text = "Listar usuarios"
         Me.ListarUsuariosButton.UseVisualStyleBackColor = True
         '
-        'Form1
+        'frmADTest
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -76,7 +76,7 @@ Partial Class frmADTest
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "Form1"
+        Me.Name = "frmADTest"
         Me.Text = "ADTEST"
         Me.ResumeLayout(False)
 
